@@ -1,0 +1,4 @@
+Public Class cInternet
+
+
+End Class

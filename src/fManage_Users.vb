@@ -152,8 +152,8 @@ Public Class fManage_Users
         Dim bottom_text As String
 
         user_count = (cLoggin.Users_List.Count).ToString
-        show_seats = (CType(cMain.LicInfo.Item(1).App_Seats, Integer)).ToString
-        my_mode = CType(cMain.LicInfo.Item(1).App_Mode, Integer)
+        show_seats = (CType(cMain.LicInfo(1).App_Seats, Integer)).ToString
+        my_mode = CType(cMain.LicInfo(1).App_Mode, Integer)
 
         ' Set bottom label     
         ' If Demo mode DO not show seat allocation

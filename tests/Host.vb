@@ -54,7 +54,8 @@ Friend Module Host
                 Return Host_Call()
             Finally
                 Clock.Stop()
-                Assert.True(Steps.Count = 0, "Dialogs expected but not shown: " & Steps.Count & "; shown: " & String.Join(" / ", Shown))
+                Assert.True(Steps.Count = 0 AndAlso Not Shown.Any(Function(s) s.StartsWith("Unanswered")),
+                            "Steps left: " & Steps.Count & "; dialogs: " & String.Join(" / ", Shown))
             End Try
         End Using
     End Function
@@ -84,7 +85,15 @@ Friend Module Host
         Last_Form = Top
         Shown.Add(Describe(Top))
         Dim [Step] As Action(Of Form) = Steps.Dequeue
-        Top.BeginInvoke([Step], Top)
+        Top.BeginInvoke(New Action(Sub() Act([Step], Top)))
+    End Sub
+
+    Private Sub Act(ByVal [Step] As Action(Of Form), ByVal Dialog As Form)
+        Try
+            [Step](Dialog)
+        Catch ex As Exception
+            Shown.Add("Unanswered, the step failed: " & ex.ToString)
+        End Try
     End Sub
 
     Private Function Describe(ByVal Dialog As Form) As String

@@ -11,9 +11,8 @@ Friend Module Host
     Private Last_Form As Form
     Private Idle_Ticks As Integer
 
-    Friend Function Start(Optional ByVal Password As Long = 314159) As Boolean
-        Folder = New_Folder()
-        Delete_Network_Setup()
+    Friend Function Start(Optional ByVal Password As Long = 314159, Optional ByVal Public_Folder As String = Nothing) As Boolean
+        Folder = If(Public_Folder, New_Folder())
         cMain.Error_Log.Clear()
         cMain.PreFill = New cMain.strPreFill
         Dim Info() As Object = {Nothing, "Test Host", "TestHost", "1.0", "support@host.example", "register@host.example",

@@ -46,6 +46,19 @@ Public Class SeatTests
     End Sub
 
     <Fact>
+    Public Sub Users_list_keeps_each_user_once_with_the_time_after_the_bracket()
+        Host.Start()
+        IO.File.WriteAllLines(cMain.FileInfo.Users_Filepath, {Alice, "", "  User:[pc1/ALICE], 12/16/2026 10:00:00 (UTC)", "Guest", Bob})
+        Assert.Equal(2, cLoggin.Get_User_List(cMain.FileInfo.Users_Filepath))
+        Assert.Equal({"[PC1/alice]", "[PC2/bob]"}, cLoggin.Users_List.Cast(Of String))
+        Assert.Equal({"12/15/2026 08:30:00 (UTC)", "12/15/2026 09:45:10 (UTC)"}, cLoggin.Loggin_Time_List.Cast(Of String))
+
+        Dim Missing As String = IO.Path.Combine(Folder, "Missing.list")
+        Assert.Equal(0, cLoggin.Get_User_List(Missing))
+        Assert.Equal("", IO.File.ReadAllText(Missing))
+    End Sub
+
+    <Fact>
     Public Sub Manage_Users_lists_the_users_and_Reset_leaves_only_this_one()
         Host.Start()
         IO.File.WriteAllLines(cMain.FileInfo.Users_Filepath, {Alice, Bob})

@@ -21,10 +21,16 @@ Friend Module Host
         Return cMain.Initialize(Info)
     End Function
 
-    Friend Function New_Folder() As String
-        Dim Path As String = IO.Path.Combine(IO.Path.GetTempPath, "xlicensing4-" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(Path)
+    ' The folders of one run, under one root that the next run clears.
+    Private ReadOnly Root As String = Clear_Root(IO.Path.Combine(IO.Path.GetTempPath, "xlicensing4-tests"))
+
+    Private Function Clear_Root(ByVal Path As String) As String
+        If IO.Directory.Exists(Path) Then IO.Directory.Delete(Path, True)
         Return Path
+    End Function
+
+    Friend Function New_Folder() As String
+        Return IO.Directory.CreateDirectory(IO.Path.Combine(Root, Guid.NewGuid.ToString("N"))).FullName
     End Function
 
     ''' <summary>Network_Setup.xml beside the DLL, which Initialize reads.</summary>

@@ -164,8 +164,9 @@ Namespace C1.Win.C1FlexGrid
     Public Class GridRows
         Private ReadOnly Grid As C1FlexGrid
         Private Row_Count As Integer = 1
-        Private Fixed_Count As Integer = 1
-        Private Default_Size As Integer = 20
+
+        Public Property Fixed As Integer = 1
+        Public Property DefaultSize As Integer = 20
 
         Friend Sub New(ByVal Owner As C1FlexGrid)
             Grid = Owner
@@ -181,26 +182,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Fixed As Integer
-            Get
-                Return Fixed_Count
-            End Get
-            Set(value As Integer)
-                Fixed_Count = value
-                Grid.Redraw()
-            End Set
-        End Property
-
-        Public Property DefaultSize As Integer
-            Get
-                Return Default_Size
-            End Get
-            Set(value As Integer)
-                Default_Size = value
-                Grid.Redraw()
-            End Set
-        End Property
-
         Public Sub Add()
             Count += 1
         End Sub
@@ -209,7 +190,8 @@ Namespace C1.Win.C1FlexGrid
     Public Class GridCols
         Private ReadOnly Grid As C1FlexGrid
         Private ReadOnly Columns As New List(Of GridCol)
-        Private Fixed_Count As Integer = 1
+
+        Public Property Fixed As Integer = 1
 
         Friend Sub New(ByVal Owner As C1FlexGrid)
             Grid = Owner
@@ -222,20 +204,10 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(value As Integer)
                 While Columns.Count < value
-                    Columns.Add(New GridCol(Grid))
+                    Columns.Add(New GridCol)
                 End While
                 If Columns.Count > value Then Columns.RemoveRange(Math.Max(value, 0), Columns.Count - Math.Max(value, 0))
                 Grid.Trim_Cells()
-            End Set
-        End Property
-
-        Public Property Fixed As Integer
-            Get
-                Return Fixed_Count
-            End Get
-            Set(value As Integer)
-                Fixed_Count = value
-                Grid.Redraw()
             End Set
         End Property
 
@@ -247,34 +219,9 @@ Namespace C1.Win.C1FlexGrid
     End Class
 
     Public Class GridCol
-        Private ReadOnly Grid As C1FlexGrid
-        Private Col_Width As Integer = -1
-        Private Align As TextAlignEnum = TextAlignEnum.LeftCenter
-
-        Friend Sub New(ByVal Owner As C1FlexGrid)
-            Grid = Owner
-        End Sub
-
         ' -1 is the grid's default width
-        Public Property Width As Integer
-            Get
-                Return Col_Width
-            End Get
-            Set(value As Integer)
-                Col_Width = value
-                Grid.Redraw()
-            End Set
-        End Property
-
-        Public Property TextAlign As TextAlignEnum
-            Get
-                Return Align
-            End Get
-            Set(value As TextAlignEnum)
-                Align = value
-                Grid.Redraw()
-            End Set
-        End Property
+        Public Property Width As Integer = -1
+        Public Property TextAlign As TextAlignEnum = TextAlignEnum.LeftCenter
     End Class
 
     Public Class GridStyles

@@ -2,11 +2,11 @@ Public Class LicenceFileTests
 
     ' Loads a licence file that the library wrote, applies the change, signs the record again
     ' unless the change is to the key code itself, and returns what cValidate made of it.
-    Private Shared Function Check(ByVal Change As Action, Optional ByVal Boxes As Integer = 1, Optional ByVal Sign As Boolean = True) As String
+    Private Shared Function Check(Optional ByVal Change As Action = Nothing, Optional ByVal Boxes As Integer = 1, Optional ByVal Sign As Boolean = True) As String
         Host.Start()
         Write_Licence()
         Assert.True(cRead.Licence_XML_File(cMain.FileInfo.Licence_Filepath))
-        Change()
+        Change?.Invoke()
         If Sign Then cMain.LicInfo(1).KeyCode = cBuild.Licence_File_KeyCode(1)
         Dim Valid As Boolean = Run(Function() cValidate.Licence_XML_File(), Enumerable.Repeat(Press("OK"), Boxes).ToArray)
         Return If(Valid, "valid", Last_Error().Replace("cValidate.Licence_XML_File(): ", ""))
@@ -14,8 +14,8 @@ Public Class LicenceFileTests
 
     <Fact>
     Public Sub Licence_XML_File_checks_codes_dates_and_the_key_code()
-        Dim Today As Long
-        Assert.Equal("valid", Check(Sub() Today = cMain.SysInfo.SysDate, 0))
+        Dim Today As Long = CLng(Date.Today.ToOADate)
+        Assert.Equal("valid", Check(Boxes:=0))
         Assert.Equal("Invalid application code encountered.", Check(Sub() cMain.LicInfo(1).App_Code = "43"))
         Assert.Equal("Clock is set before release date.", Check(Sub() cMain.AppInfo.Exe_Date = Today + 1))
         Assert.Equal("Clock is set before first use.", Check(Sub() cMain.LicInfo(1).First_Use = CStr(Today + 1)))

@@ -32,8 +32,9 @@ Public Class cLoggin
         Users_List.Clear()
         Loggin_Time_List.Clear()
 
+        Dim sr As System.IO.StreamReader = Nothing
         Try
-            Dim sr As New System.IO.StreamReader(Filepath)
+            sr = New System.IO.StreamReader(Filepath)
             Dim Line As String
             Do
                 Line = sr.ReadLine()
@@ -72,6 +73,7 @@ Public Class cLoggin
         Catch FIOEx As Exception
             ' Any read failure, such as a missing file, creates an empty file. The result is 0, or
             ' -1 if that fails too. The lists keep whatever was read before the failure.
+            If sr IsNot Nothing Then sr.Close()
             RetVal = Initialize_User_List(Filepath)
         End Try
 
@@ -139,7 +141,7 @@ Public Class cLoggin
         Dim newtext As String = ""
 
         ' Rebuilds the whole file from the in-memory lists, dropping every exact match of UserID.
-        ' The lists themselves are left unchanged.
+        ' Once the file is written, the lists drop them too.
         For I As Integer = 0 To Users_List.Count - 1
             If Users_List(I).ToString <> UserID Then
                 newtext += "User:" + Users_List(I).ToString + ", " + Loggin_Time_List(I).ToString + vbCrLf
@@ -148,6 +150,10 @@ Public Class cLoggin
 
         Try
             System.IO.File.WriteAllText(Filepath, newtext)
+            Do While Users_List.Contains(UserID)
+                Loggin_Time_List.RemoveAt(Users_List.IndexOf(UserID))
+                Users_List.Remove(UserID)
+            Loop
 
         Catch FIOEx As Exception
             ErrMessage = FIOEx.Message
@@ -183,6 +189,7 @@ Public Class cLoggin
             Users_List.Clear()
             Loggin_Time_List.Clear()
             RVb = Add_To_Users_List(cMain.FileInfo.Users_Filepath, cMain.LogInfo.ID, cMain.LogInfo.Time)
+            RetVal = RVb
             cMain.LogInfo.Visitor = "1"
 
         Catch FIOEx As Exception

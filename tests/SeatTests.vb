@@ -35,6 +35,7 @@ Public Class SeatTests
 
         Assert.True(cMain.Logoff_User())
         Assert.Equal({Alice}, Users())
+        Assert.Equal(-1, cLoggin.Look_For_UserID())
 
         IO.File.WriteAllLines(cMain.FileInfo.Users_Filepath, {Alice, Bob})
         Assert.False(Run(Function() cMain.Logon_User(1), Press("OK")))

@@ -328,7 +328,7 @@ Public Class cBuild
                 sw.WriteLine("")
                 sw.WriteLine("[Application] " & cMain.AppInfo.Title)
                 sw.WriteLine("[Version] " & cMain.AppInfo.Version)
-                sw.WriteLine("[Date] " & CStr(cMain.SysInfo.SysDate))
+                sw.WriteLine("[Date] " & cMain.SysInfo.SysDate)
                 sw.WriteLine("[Username] " & cMain.PreFill.Username)
                 sw.WriteLine("[Company] " & cMain.PreFill.Company)
                 sw.WriteLine("[Address] " & cMain.PreFill.Address)
@@ -395,7 +395,7 @@ Public Class cBuild
         Back &= "%0D%0A"
         Back &= "[Application] " & cMain.AppInfo.Title & "%0D%0A"
         Back &= "[Version] " & cMain.AppInfo.Version & "%0D%0A"
-        Back &= "[Date] " & CStr(cMain.SysInfo.SysDate) & "%0D%0A"
+        Back &= "[Date] " & cMain.SysInfo.SysDate & "%0D%0A"
         Back &= "[Username] " & cMain.PreFill.Username & "%0D%0A"
         Back &= "[Company] " & cMain.PreFill.Company & "%0D%0A"
         Back &= "[Address] " & cMain.PreFill.Address & "%0D%0A"
@@ -437,10 +437,7 @@ Public Class cBuild
                 sw.WriteLine("ACTIVATION LOG FILE")
                 sw.WriteLine("=================================================")
 
-                Dim vDLLVersion As String = cMain.Get_DLL_Version()
-                Dim vDLLVersionDge As String = vDLLVersion.Replace("...xLicensing4.dll", "xLicensing4.dll:")
-
-                sw.WriteLine(vDLLVersionDge)
+                sw.WriteLine(cMain.Get_DLL_Version().Replace("...xLicensing4.dll", "xLicensing4.dll:"))
                 sw.WriteLine("")
 
                 sw.WriteLine("SysInfo.SysDate: " & cMain.SysInfo.SysDate.ToString)

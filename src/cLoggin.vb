@@ -112,14 +112,12 @@ Public Class cLoggin
         Try
             Using sw As System.IO.StreamWriter = System.IO.File.AppendText(Filepath)
 
-                Dim bigstring As String = ""
                 ' The lists are updated before the write, so a failed WriteLine leaves them
                 ' holding the entry.
                 Users_List.Add(UserID)
                 Loggin_Time_List.Add(TimeID)
 
-                bigstring = "User:" + UserID + ", " + TimeID
-                sw.WriteLine(bigstring)
+                sw.WriteLine("User:" + UserID + ", " + TimeID)
                 sw.Close()
             End Using
 
@@ -178,18 +176,16 @@ Public Class cLoggin
     Public Shared Function Reset_User_List() As Boolean
 
         Dim RetVal As Boolean = True
-        Dim RVb As Boolean
 
 
         Try
             System.IO.File.Delete(cMain.FileInfo.Users_Filepath)
             System.Windows.Forms.Application.DoEvents()
-            Dim ErrMessage As String = cMain.Set_User_LogInfo()
+            cMain.Set_User_LogInfo()
             ' Clearing first means the lists end up holding only the current user.
             Users_List.Clear()
             Loggin_Time_List.Clear()
-            RVb = Add_To_Users_List(cMain.FileInfo.Users_Filepath, cMain.LogInfo.ID, cMain.LogInfo.Time)
-            RetVal = RVb
+            RetVal = Add_To_Users_List(cMain.FileInfo.Users_Filepath, cMain.LogInfo.ID, cMain.LogInfo.Time)
             cMain.LogInfo.Visitor = "1"
 
         Catch FIOEx As Exception

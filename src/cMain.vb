@@ -201,7 +201,7 @@ Public Class cMain
             FileInfo.Users_Filepath = IO.Path.Combine(SysInfo.Public_Folder, FileInfo.Users_File)
 
             ' Get log-in information
-            Dim sRetVal As String = Set_User_LogInfo()
+            Set_User_LogInfo()
 
             ' Set object variables to default values
             Reset_Licence_Info(0)       ' Blank default values
@@ -384,8 +384,7 @@ Public Class cMain
     ''' </summary>
     Public Shared Function Manage_Users() As Boolean
 
-        Dim iCount As Integer = 0
-        iCount = cLoggin.Get_User_List(FileInfo.Users_Filepath)
+        cLoggin.Get_User_List(FileInfo.Users_Filepath)
         Dim fNote As New fManage_Users
         Dim bRetVal As Boolean = fNote.Show_Form
 
@@ -789,10 +788,10 @@ Public Class cMain
             Dim currentVersion As System.Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
             ' The result has the form "...<name>.dll v.Major.Minor.Build.Revision".
             sRetVal = sRetVal & sName & ".dll v."
-            sRetVal = sRetVal & CStr(currentVersion.Major) & "."
-            sRetVal = sRetVal & CStr(currentVersion.Minor) & "."
-            sRetVal = sRetVal & CStr(currentVersion.Build) & "."
-            sRetVal = sRetVal & CStr(currentVersion.Revision)
+            sRetVal = sRetVal & currentVersion.Major & "."
+            sRetVal = sRetVal & currentVersion.Minor & "."
+            sRetVal = sRetVal & currentVersion.Build & "."
+            sRetVal = sRetVal & currentVersion.Revision
 
         Catch ex As Exception
             sRetVal = "...Error in Get_DLL_Version().  Unable to get xLicensing4.dll version."
@@ -950,10 +949,9 @@ Public Class cMain
     Public Shared Sub View_Activation_Log()
 
         ' Define local variables
-        Dim sTempDir As String = IO.Path.GetTempPath
         ' GetTempPath ends with a directory separator, so plain concatenation builds a valid path.
-        Dim sFilepath As String = sTempDir & AppInfo.Title & " - Activation.log"
-        Dim bSuccess As Boolean = cBuild.Activation_Log(sFilepath)
+        Dim sFilepath As String = IO.Path.GetTempPath & AppInfo.Title & " - Activation.log"
+        cBuild.Activation_Log(sFilepath)
 
         ' view the activation log in Notepad
         cUtilities.View_In_Notepad(sFilepath)

@@ -8,7 +8,7 @@ Public Class fActivation_Options
     ''' </summary>
     Friend Function Show_Form() As Integer
         Me.ShowDialog()
-        Return (Selected_Option)
+        Return Selected_Option
     End Function
 
     Private Sub fActivation_Options_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

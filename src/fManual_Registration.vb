@@ -144,7 +144,6 @@ Public Class fManual_Registration
         Dim City As String = Trim(txtCity.Text)
         Dim Email As String = Trim(txtEmail.Text)
         Dim Passed As Boolean
-        Dim sTemp As String = ""
 
         Passed = False
         ' Each failed check throws with the text shown to the user, so only the first failing
@@ -174,9 +173,7 @@ Public Class fManual_Registration
             Passed = True
 
         Catch ex As Exception
-            Dim sMsg As String = ""
-            sMsg &= ex.Message
-            MsgBox(sMsg, MsgBoxStyle.Information, "Invalid Information")
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Invalid Information")
             Passed = False
         End Try
 

@@ -716,7 +716,7 @@ Public Class cMain
         sMessage &= vbNewLine & vbNewLine
         sMessage &= "You will be required to enter your unique serial No. and a new activation code to re-activate your licence."
 
-        Dim iRetVal As MsgBoxResult = MsgBox(sMessage, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Reset Activation")
+        Dim iRetVal As MsgBoxResult = MsgBox(sMessage, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Reset Activation")
         If iRetVal = MsgBoxResult.Yes Then
             Dim sFile As String = ""
 

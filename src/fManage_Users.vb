@@ -193,13 +193,11 @@ Public Class fManage_Users
         temp_txt = temp_txt & "Are you sure?  This action will disconnect all users from " & cMain.AppInfo.Title & ".  "
         temp_txt = temp_txt & "Once disconnected, users will be able to save their data but may not be able to complete their analysis."
 
-        Dim msgboxresult As MsgBoxResult
+        Dim answer As MsgBoxResult
 
-        ' AbortRetryIgnore (2) Or OkCancel (1) gives 3, the YesNoCancel style, so the box shows
-        ' Yes, No and Cancel, which the cases below match.
-        msgboxresult = MsgBox(temp_txt, MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Reset")
+        answer = MsgBox(temp_txt, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Reset")
 
-        Select Case msgboxresult
+        Select Case answer
 
             Case MsgBoxResult.Yes
 

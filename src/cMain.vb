@@ -385,8 +385,8 @@ Public Class cMain
     Public Shared Function Manage_Users() As Boolean
 
         cLoggin.Get_User_List(FileInfo.Users_Filepath)
-        Dim fNote As New fManage_Users
-        Dim bRetVal As Boolean = fNote.Show_Form
+        Dim fUsers As New fManage_Users
+        Dim bRetVal As Boolean = fUsers.Show_Form
 
         Return bRetVal
 
@@ -577,22 +577,22 @@ Public Class cMain
 
         ' Decide what to show the user
         Dim sMessage As String = "" ' message to display
-        Dim bExpired As Boolean
-        Dim sDate As String = ""
+        Dim bHasExpiry As Boolean
+        Dim sWarning As String = ""
         ' "Real" expiry date
         lDate = CLng(LicInfo(1).App_Expiry)
         If lDate < 50000 Then
             ' We have an expiry date
-            bExpired = True
+            bHasExpiry = True
             sExpiration = "is set to expire on " & sExpiry
-            sDate = Environment.NewLine & Environment.NewLine
-            sDate &= "WARNING: Changing the system date in an attempt to bypass "
-            sDate &= "the expiration will disable the application."
+            sWarning = Environment.NewLine & Environment.NewLine
+            sWarning &= "WARNING: Changing the system date in an attempt to bypass "
+            sWarning &= "the expiration will disable the application."
         Else
             ' No real expiry date
-            bExpired = False
+            bHasExpiry = False
             sExpiration = "has no set expiry date"
-            sDate = ""
+            sWarning = ""
         End If
 
 
@@ -612,27 +612,27 @@ Public Class cMain
                 sMessage = "This BETA version is activated until " & sExpiry & ".  "
                 sMessage &= "Some features are still under development and may not be available.  "
                 sMessage &= "Please send questions or comments to " & AppInfo.E_Mail_Support & "."
-                sMessage &= sDate
+                sMessage &= sWarning
 
             Case "EDUCATIONAL"
                 sMessage = "This application is activated as an EDUCATIONAL version and "
                 sMessage &= sExpiration & ".  "
                 sMessage &= "Some features may be disabled or unavailable.  "
                 sMessage &= "Please send questions or comments to " & AppInfo.E_Mail_Support & "."
-                sMessage &= sDate
+                sMessage &= sWarning
 
             Case "BASIC", "STANDARD", "PROFESSIONAL"
                 sMessage = "This application is activated as a " & sMode & " version and "
                 sMessage &= sExpiration & ".  "
                 sMessage &= "Please send questions or comments to " & AppInfo.E_Mail_Support & "."
-                sMessage &= sDate
+                sMessage &= sWarning
         End Select
 
         ' Add error message
         Error_Log.Add("cMain.Show_Activation_Message(): " & sMessage)
 
         ' Force the display of the message if necessary
-        If bExpired Then Force = True
+        If bHasExpiry Then Force = True
         If Force Then
             Select Case sMode
                 Case "DEMO"
